@@ -2,6 +2,302 @@ Option Strict Off
 Option Explicit On
 
 Namespace Simulation_Package
+''' <summary>
+''' Copy and ToText take the two fields in this order, non-critical before critical.
+''' </summary>
+<Serializable()> _
+Friend Class Msg_LC_Failure_Status
+	
+	Inherits SMSupport.SMEventMessage
+	Implements SySimFWK.ICopyable, SySimFWK.ITextable
+	
+	
+    Public ReportedNonCriticalFailureState As NonCriticalFailureStatusState
+    Public ReportedCriticalFailureState As CriticalFailureStatusState
+    Public Const Id As Integer = 1
+    Public Sub New(ByVal ReportedNonCriticalFailureState As NonCriticalFailureStatusState, ByVal ReportedCriticalFailureState As CriticalFailureStatusState)
+        MyBase.New(Id, Nothing)
+        Me.ReportedNonCriticalFailureState = ReportedNonCriticalFailureState
+        Me.ReportedCriticalFailureState = ReportedCriticalFailureState
+    End Sub
+
+    Public Overrides Function GetStudioId() As String
+        Return "5440725f-5f89-463d-88c2-cff91d260e45"
+    End Function
+
+    Public Overrides Function GetMessageName() As String
+        Return "Simulation_Package.Msg_LC_Failure_Status"
+    End Function
+
+    Public Overrides Function GetMessageKind() As SMSupport.SMMessageType
+        Return SMSupport.SMMessageType.DIRECT
+    End Function
+	
+    Public Sub New(ByVal Sndr As Object)
+        MyBase.New(Id, Sndr)
+    End Sub
+    Public Overridable Function Copy(ByVal POrigin As SySimFWK.ICopyable) As Boolean Implements SySimFWK.ICopyable.Copy
+        Dim Orig As Msg_LC_Failure_Status
+        Copy = False
+        If Not POrigin Is Nothing Then
+            Orig = POrigin
+            If Not ReportedNonCriticalFailureState = Orig.ReportedNonCriticalFailureState Then
+                ReportedNonCriticalFailureState = Orig.ReportedNonCriticalFailureState
+                Copy = True
+            End If
+            If Not ReportedCriticalFailureState = Orig.ReportedCriticalFailureState Then
+                ReportedCriticalFailureState = Orig.ReportedCriticalFailureState
+                Copy = True
+            End If
+        End If
+    End Function
+
+    Public Overridable Sub ToText(ByRef Txt As String, ByVal ShowContainment As Boolean) Implements SySimFWK.ITextable.ToText
+        If ShowContainment Then
+            Txt = Txt & "("
+        End If
+        If Txt <> "" AndAlso Not Txt.EndsWith("(") Then
+            Txt = Txt & ","
+        End If
+        SySimFWK.ODataUtils.ToText(ReportedNonCriticalFailureState, Txt, False)
+        If Txt <> "" AndAlso Not Txt.EndsWith("(") Then
+            Txt = Txt & ","
+        End If
+        SySimFWK.ODataUtils.ToText(ReportedCriticalFailureState, Txt, False)
+        If ShowContainment Then
+            Txt = Txt & ")"
+        End If
+    End Sub
+
+End Class
+
+''' <summary>
+''' Copy and ToText take the timer overrun before the changed monitoring parameter.
+''' </summary>
+<Serializable()> _
+Friend Class Msg_LC_Monitoring_Status
+	
+	Inherits SMSupport.SMEventMessage
+	Implements SySimFWK.ICopyable, SySimFWK.ITextable
+	
+	
+    Public ReportedTimerOverrunState As TimerOverrunState
+    Public ReportedChangedMonitoringParameter As ChangendMonitoringStatus
+    Public Const Id As Integer = 2
+    Public Sub New(ByVal ReportedTimerOverrunState As TimerOverrunState, ByVal ReportedChangedMonitoringParameter As ChangendMonitoringStatus)
+        MyBase.New(Id, Nothing)
+        Me.ReportedTimerOverrunState = ReportedTimerOverrunState
+        Me.ReportedChangedMonitoringParameter = ReportedChangedMonitoringParameter
+    End Sub
+
+    Public Overrides Function GetStudioId() As String
+        Return "1d451154-23ca-4ba2-a275-dd977451df8f"
+    End Function
+
+    Public Overrides Function GetMessageName() As String
+        Return "Simulation_Package.Msg_LC_Monitoring_Status"
+    End Function
+
+    Public Overrides Function GetMessageKind() As SMSupport.SMMessageType
+        Return SMSupport.SMMessageType.DIRECT
+    End Function
+	
+    Public Sub New(ByVal Sndr As Object)
+        MyBase.New(Id, Sndr)
+    End Sub
+    Public Overridable Function Copy(ByVal POrigin As SySimFWK.ICopyable) As Boolean Implements SySimFWK.ICopyable.Copy
+        Dim Orig As Msg_LC_Monitoring_Status
+        Copy = False
+        If Not POrigin Is Nothing Then
+            Orig = POrigin
+            If Not ReportedTimerOverrunState = Orig.ReportedTimerOverrunState Then
+                ReportedTimerOverrunState = Orig.ReportedTimerOverrunState
+                Copy = True
+            End If
+            If Not ReportedChangedMonitoringParameter = Orig.ReportedChangedMonitoringParameter Then
+                ReportedChangedMonitoringParameter = Orig.ReportedChangedMonitoringParameter
+                Copy = True
+            End If
+        End If
+    End Function
+
+    Public Overridable Sub ToText(ByRef Txt As String, ByVal ShowContainment As Boolean) Implements SySimFWK.ITextable.ToText
+        If ShowContainment Then
+            Txt = Txt & "("
+        End If
+        If Txt <> "" AndAlso Not Txt.EndsWith("(") Then
+            Txt = Txt & ","
+        End If
+        SySimFWK.ODataUtils.ToText(ReportedTimerOverrunState, Txt, False)
+        If Txt <> "" AndAlso Not Txt.EndsWith("(") Then
+            Txt = Txt & ","
+        End If
+        SySimFWK.ODataUtils.ToText(ReportedChangedMonitoringParameter, Txt, False)
+        If ShowContainment Then
+            Txt = Txt & ")"
+        End If
+    End Sub
+
+End Class
+
+<Serializable()> _
+Friend Class Msg_Local_Operation_Handover
+	
+	Inherits SMSupport.SMEventMessage
+	Implements SySimFWK.ICopyable, SySimFWK.ITextable
+	
+	
+    Public ReportedLocalOperationHandoverState As LocalOperationHandoverState
+    Public Const Id As Integer = 3
+    Public Sub New(ByVal ReportedLocalOperationHandoverState As LocalOperationHandoverState)
+        MyBase.New(Id, Nothing)
+        Me.ReportedLocalOperationHandoverState = ReportedLocalOperationHandoverState
+    End Sub
+
+    Public Overrides Function GetStudioId() As String
+        Return "0594e445-4f73-4600-b6fa-6ea8eb085fe1"
+    End Function
+
+    Public Overrides Function GetMessageName() As String
+        Return "Simulation_Package.Msg_Local_Operation_Handover"
+    End Function
+
+    Public Overrides Function GetMessageKind() As SMSupport.SMMessageType
+        Return SMSupport.SMMessageType.DIRECT
+    End Function
+	
+    Public Sub New(ByVal Sndr As Object)
+        MyBase.New(Id, Sndr)
+    End Sub
+    Public Overridable Function Copy(ByVal POrigin As SySimFWK.ICopyable) As Boolean Implements SySimFWK.ICopyable.Copy
+        Dim Orig As Msg_Local_Operation_Handover
+        Copy = False
+        If Not POrigin Is Nothing Then
+            Orig = POrigin
+            If Not ReportedLocalOperationHandoverState = Orig.ReportedLocalOperationHandoverState Then
+                ReportedLocalOperationHandoverState = Orig.ReportedLocalOperationHandoverState
+                Copy = True
+            End If
+        End If
+    End Function
+
+    Public Overridable Sub ToText(ByRef Txt As String, ByVal ShowContainment As Boolean) Implements SySimFWK.ITextable.ToText
+        If ShowContainment Then
+            Txt = Txt & "("
+        End If
+        If Txt <> "" AndAlso Not Txt.EndsWith("(") Then
+            Txt = Txt & ","
+        End If
+        SySimFWK.ODataUtils.ToText(ReportedLocalOperationHandoverState, Txt, False)
+        If ShowContainment Then
+            Txt = Txt & ")"
+        End If
+    End Sub
+
+End Class
+
+<Serializable()> _
+Friend Class Msg_Obstacle_Detection_Status
+	
+	Inherits SMSupport.SMEventMessage
+	Implements SySimFWK.ICopyable, SySimFWK.ITextable
+	
+	
+    Public ReportedObstacleDetectionStatusState As ObstacleDetectionStatusState
+    Public Const Id As Integer = 4
+    Public Sub New(ByVal ReportedObstacleDetectionStatusState As ObstacleDetectionStatusState)
+        MyBase.New(Id, Nothing)
+        Me.ReportedObstacleDetectionStatusState = ReportedObstacleDetectionStatusState
+    End Sub
+
+    Public Overrides Function GetStudioId() As String
+        Return "734db8d7-5cda-478b-8ce9-8b51929db8a0"
+    End Function
+
+    Public Overrides Function GetMessageName() As String
+        Return "Simulation_Package.Msg_Obstacle_Detection_Status"
+    End Function
+
+    Public Overrides Function GetMessageKind() As SMSupport.SMMessageType
+        Return SMSupport.SMMessageType.DIRECT
+    End Function
+	
+    Public Sub New(ByVal Sndr As Object)
+        MyBase.New(Id, Sndr)
+    End Sub
+    Public Overridable Function Copy(ByVal POrigin As SySimFWK.ICopyable) As Boolean Implements SySimFWK.ICopyable.Copy
+        Dim Orig As Msg_Obstacle_Detection_Status
+        Copy = False
+        If Not POrigin Is Nothing Then
+            Orig = POrigin
+            If Not ReportedObstacleDetectionStatusState = Orig.ReportedObstacleDetectionStatusState Then
+                ReportedObstacleDetectionStatusState = Orig.ReportedObstacleDetectionStatusState
+                Copy = True
+            End If
+        End If
+    End Function
+
+    Public Overridable Sub ToText(ByRef Txt As String, ByVal ShowContainment As Boolean) Implements SySimFWK.ITextable.ToText
+        If ShowContainment Then
+            Txt = Txt & "("
+        End If
+        If Txt <> "" AndAlso Not Txt.EndsWith("(") Then
+            Txt = Txt & ","
+        End If
+        SySimFWK.ODataUtils.ToText(ReportedObstacleDetectionStatusState, Txt, False)
+        If ShowContainment Then
+            Txt = Txt & ")"
+        End If
+    End Sub
+
+End Class
+
+''' <summary>
+''' Asks F_SCI_LC_Report for a status report; its queue dispatches it by this Id.
+''' </summary>
+<Serializable()> _
+Friend Class Start_Status_Report
+	
+	Inherits SMSupport.SMEventMessage
+	Implements SySimFWK.ICopyable, SySimFWK.ITextable
+	
+	
+    Public Const Id As Integer = 5
+
+    Public Overrides Function GetStudioId() As String
+        Return "48196696-cc52-49d9-ba0f-aca10fa13d1d"
+    End Function
+
+    Public Overrides Function GetMessageName() As String
+        Return "Simulation_Package.Start_Status_Report"
+    End Function
+
+    Public Overrides Function GetMessageKind() As SMSupport.SMMessageType
+        Return SMSupport.SMMessageType.DIRECT
+    End Function
+	
+    Public Sub New(ByVal Sndr As Object)
+        MyBase.New(Id, Sndr)
+    End Sub
+    Public Overridable Function Copy(ByVal POrigin As SySimFWK.ICopyable) As Boolean Implements SySimFWK.ICopyable.Copy
+        Dim Orig As Start_Status_Report
+        Copy = False
+        If Not POrigin Is Nothing Then
+            Orig = POrigin
+        End If
+    End Function
+
+    Public Overridable Sub ToText(ByRef Txt As String, ByVal ShowContainment As Boolean) Implements SySimFWK.ITextable.ToText
+        If ShowContainment Then
+            Txt = Txt & "("
+        End If
+        If ShowContainment Then
+            Txt = Txt & ")"
+        End If
+    End Sub
+
+End Class
+
 <Serializable()> _
 Friend Class Msg_Initialisation_Completed
 	
@@ -9,8 +305,8 @@ Friend Class Msg_Initialisation_Completed
 	Implements SySimFWK.ICopyable, SySimFWK.ITextable
 
     ''' <summary>
-    ''' Every constructor passes this Id to the base class. Ids in this file run from 18 to 36, one
-    ''' value per class.
+    ''' Every constructor passes this Id to the base class. Ids in this file lie between 1 and 36,
+    ''' one value per class.
     ''' </summary>
     Public Const Id As Integer = 18
     ''' <summary>
