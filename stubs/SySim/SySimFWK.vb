@@ -131,12 +131,17 @@ Namespace SySimFWK
         Friend ReadOnly Targets As New List(Of OPort)
         ' The last value or event this port sent or accepted, as the watch shows it.
         Friend Shown As String = ""
+        Private StudioId As String
 
         Protected Sub New(Name As String, Core As OSimDeviceCore, Owner As Object)
             Me.Name = Name
             Me.Core = Core
             Me.Owner = Owner
             Core.Ports.Add(Me)
+        End Sub
+
+        Public Sub SetStudioId(Id As String)
+            StudioId = Id
         End Sub
 
         Friend Overridable Sub Latch()
