@@ -14,12 +14,12 @@ Namespace SySim.PredefinedControls
         Private WithEvents StartButton As New Button With {.Text = "Start"}
         Private WithEvents StepButton As New Button With {.Text = "Step"}
         Private WithEvents StopButton As New Button With {.Text = "Stop"}
-        Private WithEvents CommandBox As New TextBox With {.Width = 600}
+        Private WithEvents CommandBox As New TextBox With {.Width = 560}
         Private WithEvents Clock As New Timer With {.Interval = SySimFWK.OSimMaster.StepMs}
         Private ReadOnly TimeLabel As New Label With {.Text = "0 ms", .AutoSize = True, .Anchor = AnchorStyles.Left}
 
         Public Sub New()
-            Dim Bar As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True}
+            Dim Bar As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True, .WrapContents = False}
             Bar.Controls.AddRange({StartButton, StepButton, StopButton, TimeLabel, CommandBox})
             Watch.Columns.Add("Name", "Name")
             Watch.Columns.Add("Value", "Value")
@@ -62,9 +62,12 @@ Namespace SySim.PredefinedControls
 
         Private Sub ShowWatch()
             TimeLabel.Text = Master.Time & " ms"
-            Watch.Rows.Clear()
-            For Each Row As String() In Master.Watch()
-                Watch.Rows.Add(Row)
+            Dim Rows As List(Of String()) = Master.Watch()
+            ' Rows are rewritten in place while their list stays the same, so the view keeps its
+            ' scroll position as the run goes on.
+            If Watch.Rows.Count <> Rows.Count Then Watch.Rows.Clear()
+            For N As Integer = 0 To Rows.Count - 1
+                If N < Watch.Rows.Count Then Watch.Rows(N).SetValues(Rows(N)) Else Watch.Rows.Add(Rows(N))
             Next
         End Sub
     End Class
