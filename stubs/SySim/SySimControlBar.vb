@@ -9,7 +9,7 @@ Namespace SySim.PredefinedControls
     Public Class SySimControlBar
         Inherits UserControl
 
-        Public ReadOnly Master As New SySimFWK.OSimMaster
+        Private ReadOnly Master As New SySimFWK.OSimMaster
         Public ReadOnly Watch As New DataGridView With {.Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False, .RowHeadersVisible = False, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill}
         Private WithEvents StartButton As New Button With {.Text = "Start"}
         Private WithEvents StepButton As New Button With {.Text = "Step"}

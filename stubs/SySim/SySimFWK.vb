@@ -22,15 +22,13 @@ Namespace SySimFWK
             End If
         End Sub
 
+        ''' <summary>
+        ''' A value as its text; a message as its name followed by its fields in brackets.
+        ''' </summary>
         Friend Shared Function Text(Value As Object) As String
-            Dim Txt As String = ""
-            ToText(Value, Txt, False)
-            Return Txt
-        End Function
-
-        Friend Shared Function EventText(Msg As SMSupport.SMEventMessage) As String
-            Dim Txt As String = Msg.GetMessageName()
-            ToText(Msg, Txt, True)
+            Dim Msg As SMSupport.SMEventMessage = TryCast(Value, SMSupport.SMEventMessage)
+            Dim Txt As String = If(Msg Is Nothing, "", Msg.GetMessageName())
+            ToText(Value, Txt, Msg IsNot Nothing)
             Return Txt
         End Function
     End Class
@@ -150,9 +148,6 @@ Namespace SySimFWK
         Friend Overridable Sub Receive(Value As Object)
         End Sub
 
-        Friend Overridable Sub ReceiveEvent(Msg As SMSupport.SMEventMessage)
-        End Sub
-
         ''' <summary>
         ''' Sets this input from the command box; False when the text does not fit the port.
         ''' </summary>
@@ -164,19 +159,14 @@ Namespace SySimFWK
             Return Shown
         End Function
 
+        ''' <summary>
+        ''' Sends a value or an event to every input this output is bound to.
+        ''' </summary>
         Protected Sub Deliver(Value As Object)
             Shown = ODataUtils.Text(Value)
             Core.Master.Trace(Core.Name & "." & Name & " = " & Shown)
             For Each Target As OPort In Targets
                 Target.Receive(Value)
-            Next
-        End Sub
-
-        Protected Sub DeliverEvent(Msg As SMSupport.SMEventMessage)
-            Shown = ODataUtils.EventText(Msg)
-            Core.Master.Trace(Core.Name & "." & Name & " = " & Shown)
-            For Each Target As OPort In Targets
-                Target.ReceiveEvent(Msg)
             Next
         End Sub
     End Class
@@ -233,15 +223,13 @@ Namespace SySimFWK
         End Sub
 
         Friend Overrides Sub Receive(Value As Object)
-            Pending.Enqueue(Value)
-        End Sub
-
-        Friend Overrides Sub ReceiveEvent(Msg As SMSupport.SMEventMessage)
-            If Allowed.Contains(Msg.GetStudioId()) Then
-                Shown = ODataUtils.EventText(Msg)
-                CObj(Owner).GetQueue().Post(Msg)
+            If Not CarriesEvents Then
+                Pending.Enqueue(Value)
+            ElseIf Allowed.Contains(CType(Value, SMSupport.SMEventMessage).GetStudioId()) Then
+                Shown = ODataUtils.Text(Value)
+                CObj(Owner).GetQueue().Post(Value)
             Else
-                Core.Master.Trace(Core.Name & "." & Name & " refuses " & ODataUtils.EventText(Msg))
+                Core.Master.Trace(Core.Name & "." & Name & " refuses " & ODataUtils.Text(Value))
             End If
         End Sub
 
@@ -260,7 +248,7 @@ Namespace SySimFWK
             End If
             Dim MsgType As Type = AppDomain.CurrentDomain.GetAssemblies().Select(Function(A) A.GetType(Text)).FirstOrDefault(Function(Found) Found IsNot Nothing)
             If MsgType Is Nothing OrElse Not GetType(SMSupport.SMEventMessage).IsAssignableFrom(MsgType) Then Return False
-            ReceiveEvent(Activator.CreateInstance(MsgType, Core.Master))
+            Receive(Activator.CreateInstance(MsgType, Core.Master))
             Return True
         End Function
 
@@ -281,7 +269,7 @@ Namespace SySimFWK
         End Sub
 
         Public Sub SendEvent(Msg As SMSupport.SMEventMessage)
-            DeliverEvent(Msg)
+            Deliver(Msg)
         End Sub
     End Class
 
@@ -293,7 +281,7 @@ Namespace SySimFWK
         End Sub
 
         Public Sub SendEvent(Msg As SMSupport.SMEventMessage)
-            DeliverEvent(Msg)
+            Deliver(Msg)
         End Sub
     End Class
 
@@ -302,16 +290,16 @@ Namespace SySimFWK
     ''' writes one trace line to standard output for every value, event and state change.
     ''' </summary>
     Public Class OSimMaster
-        Public Const StepMs As Integer = 100
-        Public ReadOnly Cores As New List(Of OSimDeviceCore)
-        Public Time As Long
-        Public Running As Boolean
+        Friend Const StepMs As Integer = 100
+        Friend ReadOnly Cores As New List(Of OSimDeviceCore)
+        Friend Time As Long
+        Friend Running As Boolean
 
         ''' <summary>
         ''' Takes every OISimDevice field of the form, creates and binds its core, then starts
         ''' each core's machine.
         ''' </summary>
-        Public Sub Start(Form As Object)
+        Friend Sub Start(Form As Object)
             Cores.Clear()
             For Each Field As Reflection.FieldInfo In Form.GetType().GetFields(Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.DeclaredOnly)
                 Dim Device As OISimDevice = TryCast(Field.GetValue(Form), OISimDevice)
@@ -338,7 +326,7 @@ Namespace SySimFWK
         ''' One step: the time advances, every input latches its next value, then every core
         ''' runs.
         ''' </summary>
-        Public Sub DoStep()
+        Friend Sub DoStep()
             Time += StepMs
             For Each Port As OPort In Cores.SelectMany(Function(C) C.Ports)
                 Port.Latch()
@@ -348,7 +336,7 @@ Namespace SySimFWK
             Next
         End Sub
 
-        Public Sub [Stop]()
+        Friend Sub [Stop]()
             Running = False
             For Each Core As OSimDeviceCore In Cores
                 Core.EndSimulation()
@@ -359,7 +347,7 @@ Namespace SySimFWK
             Return Cores.FindAll(Function(C) C.Name = Name)
         End Function
 
-        Public Sub Trace(Text As String)
+        Friend Sub Trace(Text As String)
             Console.WriteLine("[" & Time & " ms] " & Text)
         End Sub
 
@@ -368,7 +356,7 @@ Namespace SySimFWK
         ''' to an event port, "Core:Attribute=value" sets a machine's attribute. An unknown name or
         ''' a value that does not fit is traced and changes nothing.
         ''' </summary>
-        Public Sub Execute(Command As String)
+        Friend Sub Execute(Command As String)
             Dim Eq As Integer = Command.IndexOf("="c)
             Dim Name As String = If(Eq < 0, Command, Command.Substring(0, Eq)).Trim()
             Dim Value As String = If(Eq < 0, "", Command.Substring(Eq + 1).Trim())
@@ -395,7 +383,7 @@ Namespace SySimFWK
         ''' <summary>
         ''' Every port of every core with its value, then every attribute of each running machine.
         ''' </summary>
-        Public Function Watch() As List(Of String())
+        Friend Function Watch() As List(Of String())
             Dim Rows As New List(Of String())
             For Each Core As OSimDeviceCore In Cores
                 For Each Port As OPort In Core.Ports
