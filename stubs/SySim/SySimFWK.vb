@@ -54,15 +54,17 @@ Namespace SySimFWK
         Friend ReadOnly Device As Object
         Friend ReadOnly Ports As New List(Of OPort)
         Friend Master As OSimMaster
-        Private StudioId As String
 
         Public Sub New(Device As Object, Name As String)
             Me.Device = Device
             Me.Name = Name
         End Sub
 
+        ''' <summary>
+        ''' Nothing in this stand-in reads StudioIds of cores or ports; events are told apart by
+        ''' their own.
+        ''' </summary>
         Public Sub SetStudioId(Id As String)
-            StudioId = Id
         End Sub
 
         Public Function GetSimMaster() As OSimMaster
@@ -129,7 +131,6 @@ Namespace SySimFWK
         Friend ReadOnly Targets As New List(Of OPort)
         ' The last value or event this port sent or accepted, as the watch shows it.
         Friend Shown As String = ""
-        Private StudioId As String
 
         Protected Sub New(Name As String, Core As OSimDeviceCore, Owner As Object)
             Me.Name = Name
@@ -139,7 +140,6 @@ Namespace SySimFWK
         End Sub
 
         Public Sub SetStudioId(Id As String)
-            StudioId = Id
         End Sub
 
         Friend Overridable Sub Latch()
@@ -365,6 +365,7 @@ Namespace SySimFWK
             If Not IsAttribute Then Split = Name.LastIndexOf("."c)
             Dim Core As OSimDeviceCore = If(Split < 0, Nothing, Cores.Find(Function(C) C.Name = Name.Substring(0, Split)))
             Dim Member As String = Name.Substring(Split + 1)
+            Dim Port As OPort = If(Core Is Nothing OrElse IsAttribute, Nothing, Core.GetInPorts(Member))
             If Eq < 0 OrElse Core Is Nothing Then
                 Trace("unknown name: " & Name)
             ElseIf IsAttribute Then
@@ -373,9 +374,9 @@ Namespace SySimFWK
                 ElseIf SimSupport.SimPrimitives.SetAttribute(Core.Device, Member, Value) = 0 Then
                     Trace("wrong value for " & Name & ": " & Value)
                 End If
-            ElseIf Core.GetInPorts(Member) Is Nothing Then
+            ElseIf Port Is Nothing Then
                 Trace("unknown name: " & Name)
-            ElseIf Not Core.GetInPorts(Member).SetText(Value) Then
+            ElseIf Not Port.SetText(Value) Then
                 Trace("wrong value for " & Name & ": " & Value)
             End If
         End Sub
