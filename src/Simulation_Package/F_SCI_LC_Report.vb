@@ -181,7 +181,8 @@ Partial Public Class F_SCI_LC_Report
     Protected d82in_Local_Operation_Handover As SySimFWK.OInputPort(Of String)
     Protected d50in_PDI_Connection_State As SySimFWK.OInputPort(Of String)
     ''' <summary>
-    ''' Carries only Status_Report_Completed, sent after the last report of a status request.
+    ''' Takes Start_Status_Report in and sends Status_Report_Completed out, after the last report of
+    ''' a status request.
     ''' </summary>
     Protected p3inout As SySimFWK.OInputOutputPort(Of F_SCI_Specific)
 #End Region 'State/Event Declarations
