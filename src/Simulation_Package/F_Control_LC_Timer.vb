@@ -1272,7 +1272,7 @@ Public Class F_Control_LC_Timer
     ''' </summary>
     Public Sub SMStep(ByVal NewCurrentTime As SMSupport.Time, ByRef TTL As SMSupport.Duration)
 
-        Dim TTL__ As SMSupport.Duration = CType(10000, SMSupport.Duration)
+        Dim TTL__ As SMSupport.Duration = 10000
 
         Me.CurrentTime = NewCurrentTime
 
@@ -1745,9 +1745,8 @@ Public Class F_Control_LC_Timer
         ''' Stores the message sender in Sender on the target instance.
         ''' </summary>
         Public Overrides Sub DispatchOne(ByVal Target As [SMSupport].[SMQueued], ByVal Msg As [SMSupport].[SMMessage])
-            Dim foo As F_Control_LC_Timer = CType(Target, F_Control_LC_Timer)
-            foo.Sender = CType(Msg.GetSender(), Object)
-            Dim MsgId As String = Msg.GetId()
+            Dim TargetInstance As F_Control_LC_Timer = CType(Target, F_Control_LC_Timer)
+            TargetInstance.Sender = Msg.GetSender()
         End Sub
     End Class
 

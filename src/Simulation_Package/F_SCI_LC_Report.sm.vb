@@ -2316,8 +2316,6 @@ Partial Public Class F_SCI_LC_Report
             TargetInstance.Sender = Msg.GetSender
             Select Case Msg.GetId
                 Case 5
-                    Dim Casted As Start_Status_Report
-                    Casted = CType(Msg, Start_Status_Report)
                     TargetInstance.RtsStart_Status_Report()
             End Select
         End Sub
