@@ -923,25 +923,25 @@ Public Class F_Control_LC_Timer
     End Sub
 
     ''' <summary>
-    ''' Runs the expiry transition under RtsBusy, then settles the machine. P__ is forced to True
-    ''' after dispatch, so RtsRunToCompletion runs at least once whether or not the expiry matched a
-    ''' state.
+    ''' Runs the expiry transition under RtsBusy, then settles the machine. TheCompletion is forced
+    ''' to True after dispatch, so RtsRunToCompletion runs at least once whether or not the expiry
+    ''' matched a state.
     ''' </summary>
     Private Sub RtsCLOSURE_TIMER_IS_RUNNING_Timer1()
 
         Call SMSupport.RtsBase.RtsStopTimer(Me.RtsAttCLOSURE_TIMER_IS_RUNNING_Timer1)
 
-        Dim P__ As Boolean = False
+        Dim TheCompletion As Boolean = False
 
         Call SMSupport.RtsBase.RtsLock(Me.RtsBusy)
 
-        Call Me.RtsCLOSURE_TIMER_IS_RUNNING_Timer1_In_F_Control_LC_Timer(P__)
+        Call Me.RtsCLOSURE_TIMER_IS_RUNNING_Timer1_In_F_Control_LC_Timer(TheCompletion)
 
-        P__ = True
+        TheCompletion = True
 
-        Do While P__
+        Do While TheCompletion
 
-            Call Me.RtsRunToCompletion(P__, False)
+            Call Me.RtsRunToCompletion(TheCompletion, False)
 
         Loop
 
@@ -953,17 +953,17 @@ Public Class F_Control_LC_Timer
 
         Call SMSupport.RtsBase.RtsStopTimer(Me.RtsAttTIMER_RUNNING_Timer1)
 
-        Dim P__ As Boolean = False
+        Dim TheCompletion As Boolean = False
 
         Call SMSupport.RtsBase.RtsLock(Me.RtsBusy)
 
-        Call Me.RtsTIMER_RUNNING_Timer1_In_F_Control_LC_Timer(P__)
+        Call Me.RtsTIMER_RUNNING_Timer1_In_F_Control_LC_Timer(TheCompletion)
 
-        P__ = True
+        TheCompletion = True
 
-        Do While P__
+        Do While TheCompletion
 
-            Call Me.RtsRunToCompletion(P__, False)
+            Call Me.RtsRunToCompletion(TheCompletion, False)
 
         Loop
 
@@ -1318,11 +1318,11 @@ Public Class F_Control_LC_Timer
         ' once entering OBSERVE_TIMER with IDLE and IDLE_1, then once finding nothing.
         If Not SMStarted Then
 
-            Dim TmpBool As Boolean = True
+            Dim Completion As Boolean = True
 
-            Do While TmpBool
+            Do While Completion
 
-                RtsRunToCompletion(TmpBool)
+                RtsRunToCompletion(Completion)
 
             Loop
 
