@@ -1,6 +1,6 @@
-Public Class JobTests
+Public Class SimulatorTests
 
-    ' Job 1: Step starts the run on all four blocks, binds them and runs each step; Stop ends it.
+    ' Step starts the run on all four blocks, binds them and runs each step; Stop ends it.
     <Fact>
     Public Sub StepRunsEveryBlockAndStopTerminatesThem()
         Using S As New Sim
@@ -18,7 +18,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Jobs 1 and 8: the watch reads attributes and the command box sets them.
+    ' The watch reads attributes and the command box sets them.
     <Fact>
     Public Sub CommandBoxSetsAnAttributeThroughTheMachine()
         Using S As New Sim
@@ -43,7 +43,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Job 2: the closure timer overruns after D54in ms and LCPF Idle clears the report.
+    ' The closure timer overruns after D54in ms and LCPF Idle clears the report.
     <Fact>
     Public Sub ClosureTimerOverrunIsReportedAndCleared()
         Using S As New Sim
@@ -88,7 +88,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Job 3: the connection-loss timer expires after D56in ms and OPERATIONAL resets it.
+    ' The connection-loss timer expires after D56in ms and OPERATIONAL resets it.
     <Fact>
     Public Sub ConnectionLossTimerExpiresAndResets()
         Using S As New Sim
@@ -121,7 +121,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Job 4: once the link is ESTABLISHED every input edge sends its report; a lost link stops them.
+    ' Once the link is ESTABLISHED every input edge sends its report; a lost link stops them.
     <Fact>
     Public Sub InputChangesAreReportedWhileTheLinkIsEstablished()
         Using S As New Sim
@@ -144,7 +144,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Job 5: a status request in WAITING sends the six reports, then Status_Report_Completed.
+    ' A status request in WAITING sends the six reports, then Status_Report_Completed.
     <Fact>
     Public Sub StatusRequestSendsSixReportsThenCompletion()
         Using S As New Sim
@@ -173,7 +173,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Job 6: Block5 decodes each of the seven reports into its field and telegram ports.
+    ' Block5 decodes each of the seven reports into its field and telegram ports.
     <Fact>
     Public Sub ReceiverDecodesTheReports()
         Using S As New Sim
@@ -207,7 +207,7 @@ Public Class JobTests
         End Using
     End Sub
 
-    ' Job 7: Block7 reports the detection element to Block3 while D118in is True.
+    ' Block7 reports the detection element to Block3 while D118in is True.
     <Fact>
     Public Sub DetectionElementIsObservedWhileInUse()
         Using S As New Sim
